@@ -34,7 +34,9 @@ Public Class Form1
             If selectedRow > -1 Then
 
                 ' selectedRow must still be below the row count after the refresh. Selecting the
-                ' row raises SelectionChanged, which loads its laps and header.
+                ' row raises SelectionChanged, which loads its laps and header. Mono's grid keeps the
+                ' last row selected beside it unless the selection is cleared first.
+                DataGridView1.ClearSelection()
                 DataGridView1.Rows(selectedRow).Selected = True
                 DataGridView1.FirstDisplayedScrollingRowIndex = selectedRow
                 selectedRow = -1 ' 一度処理してしまったら無駄なので消しておく
@@ -136,8 +138,10 @@ Public Class Form1
     Private Sub DataGridView1_SelectionChanged(sender As Object, e As EventArgs) Handles DataGridView1.SelectionChanged
         If startupFinished Then
             ' Pending edits belong to the run still held in TextBoxRunNo. They must be written
-            ' before UpdateDataHeader below overwrites the boxes and clears the flag.
-            If dirtyFlgHeader Then
+            ' before UpdateDataHeader below overwrites the boxes and clears the flag. Mono's grid
+            ' also raises this with no row selected, as a click moves the selection and as the
+            ' closed form is disposed; the edits wait for the row.
+            If dirtyFlgHeader AndAlso DataGridView1.SelectedRows.Count > 0 Then
                 ' The list is reloaded on the next idle pass, so the hidden track, car and memo
                 ' cells that UpdateDataHeader reads show the saved text.
                 UpdateDBDataHeader()
