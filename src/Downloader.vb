@@ -5,7 +5,7 @@ Public Class Downloader
 
     Dim enc As System.Text.Encoding = System.Text.Encoding.UTF8
 
-    Dim ipOrHost As String = "192.168.4.1"
+    Dim ipOrHost As String = My.Settings.ipOrHost
     Dim port As Integer = 23
 
     Dim tcp As System.Net.Sockets.TcpClient

@@ -43,6 +43,15 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("192.168.4.1")> _
+        Public ReadOnly Property ipOrHost() As String
+            Get
+                Return CType(Me("ipOrHost"), String)
+            End Get
+        End Property
     End Class
 End Namespace
 
