@@ -299,7 +299,7 @@ Public Class Form1
                         lapNo = 0
                         totalLaps = -1
                         workRunTime = 0
-                    Else
+                    ElseIf Not data Is Nothing Then
 
 
                         Dim d As New lapData
