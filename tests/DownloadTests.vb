@@ -56,8 +56,8 @@ Public Class DownloadTests
     End Sub
 
     ''' <summary>
-    ''' Hands the text to WriteDB as a download does, and returns the laps saved: run_no, lap_no,
-    ''' lap_time and the five sectors of each.
+    ''' Hands the text, a space for each line feed, to WriteDB as a download does, and returns the
+    ''' laps saved: run_no, lap_no, lap_time and the five sectors of each.
     ''' </summary>
     Private Shared Function Write(ByVal text As String) As Object()()
         Dim main As Form1 = ShowMain()

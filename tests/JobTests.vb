@@ -8,6 +8,23 @@ Public Class JobTests
     ' Lap best 35, sector bests 14 and 20.8; sectors 3 to 5 have no reading, so their best is 0.
     Private Shared ReadOnly Tsukuba As Integer()() = {New Integer() {3400, 1300, 2100}, New Integer() {3600, 1450, 2150}, New Integer() {3500, 1400, 2100}, New Integer() {3500, 1420, 2080}}
 
+    ''' <summary>
+    ''' Saves Motegi as run 1 and Tsukuba as run 2, and starts the main window on them.
+    ''' </summary>
+    Private Shared Function ShowTwoRuns() As Form1
+        Seed("Motegi", Motegi)
+        Seed("Tsukuba", Tsukuba)
+        Return ShowMain()
+    End Function
+
+    ''' <summary>
+    ''' Clicks the first run in the list.
+    ''' </summary>
+    Private Shared Sub SelectFirst(ByVal main As Form1)
+        main.DataGridView1.CurrentCell = main.DataGridView1.Rows(0).Cells("laps")
+        Pump()
+    End Sub
+
     Private Shared Function Struck(ByVal cell As DataGridViewCell) As Boolean
         Return cell.Style.Font IsNot Nothing AndAlso cell.Style.Font.Strikeout
     End Function
@@ -34,12 +51,9 @@ Public Class JobTests
     <Fact>
     Public Sub SelectingARunShowsItsLapsBestsAndHeader()
         Run(Sub()
-                Seed("Motegi", Motegi)
-                Seed("Tsukuba", Tsukuba)
-                Dim main As Form1 = ShowMain()
+                Dim main As Form1 = ShowTwoRuns()
 
-                main.DataGridView1.CurrentCell = main.DataGridView1.Rows(0).Cells("laps")
-                Pump()
+                SelectFirst(main)
                 Assert.Equal(50.0, main.DataGridView2.Rows(0).Cells("LapTime").Value)
                 Assert.True(Struck(main.DataGridView2.Rows(2).Cells("LapTime")))
                 Assert.Equal(Color.Yellow, main.DataGridView2.Rows(3).Cells("LapTime").Style.BackColor)
@@ -52,16 +66,13 @@ Public Class JobTests
     <Fact>
     Public Sub AHeaderEditIsSavedWhenAnotherRunIsSelected()
         Run(Sub()
-                Seed("Motegi", Motegi)
-                Seed("Tsukuba", Tsukuba)
-                Dim main As Form1 = ShowMain()
+                Dim main As Form1 = ShowTwoRuns()
 
                 main.DateTimePicker1.Value = #5/3/2026 10:20:00 AM#
                 main.TextBoxTrackName.Text = "Fuji"
                 main.TextBoxCarName.Text = "Swift"
                 main.TextBoxMemo.Text = "wet"
-                main.DataGridView1.CurrentCell = main.DataGridView1.Rows(0).Cells("laps")
-                Pump()
+                SelectFirst(main)
 
                 Dim saved As DataRow = Query("select * from run_h where run_no = 2").Rows(0)
                 Assert.Equal(#5/3/2026 10:20:00 AM#, CDate(saved("disp_date_time")))
@@ -76,11 +87,8 @@ Public Class JobTests
     <Fact>
     Public Sub DeleteAskedAndAnsweredYesTakesTheRunOffTheList()
         Run(Sub()
-                Seed("Motegi", Motegi)
-                Seed("Tsukuba", Tsukuba)
-                Dim main As Form1 = ShowMain()
-                main.DataGridView1.CurrentCell = main.DataGridView1.Rows(0).Cells("laps")
-                Pump()
+                Dim main As Form1 = ShowTwoRuns()
+                SelectFirst(main)
 
                 AnswerBoxes("No")
                 main.ToolStripMenuItem1.PerformClick()
@@ -100,11 +108,8 @@ Public Class JobTests
     <Fact>
     Public Sub EditedBestTimesAreStoredAndTheRunMarkedAgain()
         Run(Sub()
-                Seed("Motegi", Motegi)
-                Seed("Tsukuba", Tsukuba)
-                Dim main As Form1 = ShowMain()
-                main.DataGridView1.CurrentCell = main.DataGridView1.Rows(0).Cells("laps")
-                Pump()
+                Dim main As Form1 = ShowTwoRuns()
+                SelectFirst(main)
 
                 Dim shown As String = Nothing
                 Answer(GetType(DialogBestEdit), Sub(form)
