@@ -35,6 +35,7 @@ Public Class DownloadTests
                     main.Close()
                 Finally
                     stub.Kill()
+                    stub.WaitForExit()
                 End Try
             End Sub)
     End Sub

@@ -22,14 +22,15 @@ Public Module Harness
                                  AddHandler Application.ThreadException, Sub(sender, e) If failure Is Nothing Then failure = Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(e.Exception)
                                  Try
                                      body()
-                                 Catch ex As Exception When failure Is Nothing
-                                     failure = Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(ex)
+                                 Catch ex As Exception
+                                     If failure Is Nothing Then failure = Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(ex)
                                  End Try
                              End Sub)
         ui.SetApartmentState(ApartmentState.STA)
         ui.Start()
         ui.Join()
         Environment.CurrentDirectory = previous
+        Directory.Delete(folder, True)
         If failure IsNot Nothing Then failure.Throw()
     End Sub
 
