@@ -69,6 +69,10 @@ Public Module Harness
         Return main
     End Function
 
+    Public Function Struck(ByVal cell As DataGridViewCell) As Boolean
+        Return cell.Style.Font IsNot Nothing AndAlso cell.Style.Font.Strikeout
+    End Function
+
     ''' <summary>
     ''' Lets the form handle what is queued, then go idle twice, as the message loop would.
     ''' </summary>

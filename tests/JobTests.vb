@@ -3,7 +3,7 @@
 ''' </summary>
 Public Class JobTests
 
-    ' Run 1: lap best 47.5 (47.0 is dropped as too fast), so lap 2 is struck out and lap 3 yellow.
+    ' Lap best 47.5 (47.0 is dropped as too fast), so lap 2 is struck out and lap 3 yellow.
     Private Shared ReadOnly Motegi As Integer()() = {New Integer() {5000, 2000, 3000}, New Integer() {4800, 1900, 2900}, New Integer() {4700, 1850, 2850}, New Integer() {4750, 1900, 2850}}
     ' Lap best 35, sector bests 14 and 20.8; sectors 3 to 5 have no reading, so their best is 0.
     Private Shared ReadOnly Tsukuba As Integer()() = {New Integer() {3400, 1300, 2100}, New Integer() {3600, 1450, 2150}, New Integer() {3500, 1400, 2100}, New Integer() {3500, 1420, 2080}}
@@ -24,10 +24,6 @@ Public Class JobTests
         main.DataGridView1.CurrentCell = main.DataGridView1.Rows(0).Cells("laps")
         Pump()
     End Sub
-
-    Private Shared Function Struck(ByVal cell As DataGridViewCell) As Boolean
-        Return cell.Style.Font IsNot Nothing AndAlso cell.Style.Font.Strikeout
-    End Function
 
     <Fact>
     Public Sub StartListsTheRunsNotDeletedAndShowsTheNewest()

@@ -53,10 +53,7 @@ Public Class RuleTests
     Public Sub FasterThanTheBestIsStruckOutAndEqualIsYellow()
         Run(Sub()
                 Dim main As Form1 = ShowMarkedRun()
-                Dim struck = Function(row As Integer, column As String) As Boolean
-                                 Dim font As Font = main.DataGridView2.Rows(row).Cells(column).Style.Font
-                                 Return font IsNot Nothing AndAlso font.Strikeout
-                             End Function
+                Dim struck = Function(row As Integer, column As String) Harness.Struck(main.DataGridView2.Rows(row).Cells(column))
                 Dim yellow = Function(row As Integer, column As String) main.DataGridView2.Rows(row).Cells(column).Style.BackColor = Color.Yellow
 
                 Assert.Equal({True, False, False, False}, {struck(0, "LapTime"), struck(1, "LapTime"), struck(2, "LapTime"), struck(3, "LapTime")})
