@@ -49,7 +49,7 @@ Public Class DownloadTests
                 main.ButtonDownLoad.PerformClick()
                 Pump()
 
-                Assert.StartsWith("Smart Lapsに接続できません", said(0))
+                Assert.EndsWith("PCをWifiに接続してからダウンロードしてください。", said(0))
                 Assert.False(Application.OpenForms.OfType(Of FormDownLoad).Any(Function(f) f.Visible))
                 Assert.Equal(0L, Query("select count(*) from run_h").Rows(0)(0))
                 main.Close()
