@@ -332,16 +332,15 @@ Public Class CDatabase
                 variance = Math.Sqrt(varsum)
                 ' タイムがゼロ以下になる場合は１秒
                 sd = Math.Round(average - variance)
-                ' A cutoff of exactly 0 is kept, so any positive time passes.
-                If sd < 0 Then
+                If sd <= 0 Then
                     sd = 1
                 End If
 
                 For k = 1 To pDataTable.Rows.Count - 1
-                    ' The test is strictly greater than a cutoff of at least 0, so zero readings
+                    ' A time equal to the cutoff counts. The cutoff is at least 1, so zero readings
                     ' never become the best.
                     If pDataTable.Rows(k)(pFieldName) < Min And _
-                       pDataTable.Rows(k)(pFieldName) > sd Then
+                       pDataTable.Rows(k)(pFieldName) >= sd Then
                         Min = pDataTable.Rows(k)(pFieldName)
 
                     End If
@@ -350,7 +349,7 @@ Public Class CDatabase
                 ' ラップデータの50％でベストを比較
                 If count > (pDataTable.Rows.Count - 2) * 0.5 Then
                     ' The nonzero count must exceed half of the row count minus two. With 10 rows
-                    ' it must exceed 4. If no row passed the filter, Min is still 99999 here.
+                    ' it must exceed 4.
                     w_rtn = Min
                 Else
                     w_rtn = 0

@@ -27,7 +27,7 @@ Public Class DownloadTests
 
                     Assert.Equal("ダウンロードが完了しました。", said.Single())
                     Dim runs = Query("select run_no, laps, run_time, best_lap, best_sect_1, best_sect_2, best_sect_3 from run_h order by run_no").Rows
-                    Assert.Equal(New Object() {1L, 4L, 14150L, 3540L, 1500L, 2010L, 0L}, runs(0).ItemArray)
+                    Assert.Equal(New Object() {1L, 4L, 14150L, 3540L, 1490L, 2010L, 0L}, runs(0).ItemArray)
                     Assert.Equal(New Object() {2L, 4L, 21700L, 5420L, 1170L, 1790L, 2450L}, runs(1).ItemArray)
                     Assert.Equal(10L, Query("select count(*) from run_d").Rows(0)(0))
                     Assert.True(main.DataGridView1.Rows(1).Selected)

@@ -3,8 +3,8 @@
 ''' </summary>
 Public Class JobTests
 
-    ' Lap best 47.5 (47.0 is dropped as too fast), so lap 2 is struck out and lap 3 yellow.
-    Private Shared ReadOnly Motegi As Integer()() = {New Integer() {5000, 2000, 3000}, New Integer() {4800, 1900, 2900}, New Integer() {4700, 1850, 2850}, New Integer() {4750, 1900, 2850}}
+    ' Lap best 47.8 (47.0 is dropped as too fast), so lap 2 is struck out and lap 3 yellow.
+    Private Shared ReadOnly Motegi As Integer()() = {New Integer() {5000, 2000, 3000}, New Integer() {4800, 1900, 2900}, New Integer() {4700, 1850, 2850}, New Integer() {4780, 1900, 2850}}
     ' Lap best 35, sector bests 14 and 20.8; sectors 3 to 5 have no reading, so their best is 0.
     Private Shared ReadOnly Tsukuba As Integer()() = {New Integer() {3400, 1300, 2100}, New Integer() {3600, 1450, 2150}, New Integer() {3500, 1400, 2100}, New Integer() {3500, 1420, 2080}}
 
@@ -53,7 +53,7 @@ Public Class JobTests
                 Assert.Equal(50.0, main.DataGridView2.Rows(0).Cells("LapTime").Value)
                 Assert.True(Struck(main.DataGridView2.Rows(2).Cells("LapTime")))
                 Assert.Equal(Color.Yellow, main.DataGridView2.Rows(3).Cells("LapTime").Style.BackColor)
-                Assert.Equal("47.5", main.TextBoxBestLap.Text)
+                Assert.Equal("47.8", main.TextBoxBestLap.Text)
                 Assert.Equal("Motegi", main.TextBoxTrackName.Text)
                 main.Close()
             End Sub)
@@ -119,7 +119,7 @@ Public Class JobTests
                 main.ToolStripMenuItem2.PerformClick()
                 Pump()
 
-                Assert.Equal("47.5", shown)
+                Assert.Equal("47.8", shown)
                 Dim saved As DataRow = Query("select * from run_h where run_no = 1").Rows(0)
                 Assert.Equal({4700L, 1850L, 0L}, {saved("best_lap"), saved("best_sect_1"), saved("best_sect_2")})
                 Assert.True(main.DataGridView1.Rows(0).Selected)

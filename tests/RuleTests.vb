@@ -10,12 +10,18 @@ Public Class RuleTests
                 Dim rowZero As Integer = Seed("row 0", {3480}, {3600}, {3500}, {3500})
                 ' The example of SerchBestTime: 10 lies below the mean less the deviation.
                 Dim tooFast As Integer = Seed("too fast", {5000}, {4000}, {4200}, {4400}, {1000})
+                ' Rows 1-3 hold 40, 42 and 44, so the cutoff is 40, and a time equal to it counts.
+                Dim atCutoff As Integer = Seed("at cutoff", {5000}, {4000}, {4200}, {4400})
+                ' With every reading alike the cutoff is that reading.
+                Dim alike As Integer = Seed("alike", {5000}, {4500}, {4500})
                 ' Sector 1 has two readings in five laps after lap 0, not more than half.
                 Dim scarce As Integer = Seed("scarce", {4000, 1000}, {4000, 1000}, {4100, 1100}, {4200}, {4300}, {4400})
 
                 Dim best = Query("select run_no, best_lap, best_sect_1 from run_h").Rows.Cast(Of DataRow).ToDictionary(Function(r) CInt(r("run_no")))
                 Assert.Equal(3500L, best(rowZero)("best_lap"))
                 Assert.Equal(4000L, best(tooFast)("best_lap"))
+                Assert.Equal(4000L, best(atCutoff)("best_lap"))
+                Assert.Equal(4500L, best(alike)("best_lap"))
                 Assert.Equal(4100L, best(scarce)("best_lap"))
                 Assert.Equal(0L, best(scarce)("best_sect_1"))
             End Sub)
