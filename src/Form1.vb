@@ -194,7 +194,7 @@ Public Class Form1
             .TextBoxBestSect5.Text = TextBoxBestSect5.Text
 
         End With
-        If DialogBestEdit.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+        If DialogBestEdit.ShowDialog() = System.Windows.Forms.DialogResult.OK AndAlso DataGridView1.SelectedRows.Count > 0 Then
             Dim data As New runData
             With data
                 .id = DataGridView1.SelectedRows(0).Cells("run_no").Value

@@ -126,6 +126,13 @@ Public Class JobTests
                 Assert.Equal("47", main.TextBoxBestLap.Text)
                 Assert.False(Struck(main.DataGridView2.Rows(2).Cells("LapTime")))
                 Assert.Equal(Color.Yellow, main.DataGridView2.Rows(2).Cells("LapTime").Style.BackColor)
+
+                ' Confirmed with no run selected, the dialog changes nothing.
+                main.DataGridView1.ClearSelection()
+                Answer(GetType(DialogBestEdit), Sub(form) CType(form, DialogBestEdit).OK_Button.PerformClick())
+                main.ToolStripMenuItem2.PerformClick()
+                Pump()
+                Assert.Equal(4700L, Query("select best_lap from run_h where run_no = 1").Rows(0)(0))
                 main.Close()
             End Sub)
     End Sub
