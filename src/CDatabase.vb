@@ -76,12 +76,12 @@ Public Class CDatabase
             w_value = CInt(DataReader("value").ToString)
         Else
             'Insert
-            Command = _connection.CreateCommand
-            Command.CommandText = "insert into sys_id_seq values(?, 1)"
-            prmKey = Command.CreateParameter : prmKey.Value = pSeqKey
-            Command.Parameters.Add(prmKey)
-            Command.ExecuteNonQuery()
-            Command.Dispose()
+            Dim InsertCommand As SQLiteCommand = _connection.CreateCommand
+            InsertCommand.CommandText = "insert into sys_id_seq values(?, 1)"
+            prmKey = InsertCommand.CreateParameter : prmKey.Value = pSeqKey
+            InsertCommand.Parameters.Add(prmKey)
+            InsertCommand.ExecuteNonQuery()
+            InsertCommand.Dispose()
             w_value = 1
         End If
 
