@@ -304,8 +304,8 @@ Public Class CDatabase
         Dim sum As Integer
 
         ' 標準偏差(σ)を求める。
-        Dim variance As Double
-        Dim sd As Integer
+        Dim standardDeviation As Double
+        Dim cutoff As Integer
         Dim varsum As Double
 
         Dim w_rtn As Integer = 0
@@ -329,18 +329,18 @@ Public Class CDatabase
                 ' minus one.
                 varsum = varsum / (count - 1)
                 ' 標準偏差を求める
-                variance = Math.Sqrt(varsum)
+                standardDeviation = Math.Sqrt(varsum)
                 ' タイムがゼロ以下になる場合は１秒
-                sd = Math.Round(average - variance)
-                If sd <= 0 Then
-                    sd = 1
+                cutoff = Math.Round(average - standardDeviation)
+                If cutoff <= 0 Then
+                    cutoff = 1
                 End If
 
                 For k = 1 To pDataTable.Rows.Count - 1
                     ' A time equal to the cutoff counts. The cutoff is at least 1, so zero readings
                     ' never become the best.
                     If pDataTable.Rows(k)(pFieldName) < Min And _
-                       pDataTable.Rows(k)(pFieldName) >= sd Then
+                       pDataTable.Rows(k)(pFieldName) >= cutoff Then
                         Min = pDataTable.Rows(k)(pFieldName)
 
                     End If
