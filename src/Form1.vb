@@ -672,7 +672,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub MarkSectTime(ByVal pSectName As String, ByVal pBestLap As Double)
+    Private Sub MarkSectTime(ByVal pSectName As String, ByVal pBestSect As Double)
         '取り消し線スタイルを作成
 
         Dim fontStrikeout As New DataGridViewCellStyle()
@@ -689,14 +689,14 @@ Public Class Form1
             For i = 0 To .Rows.Count - 1 Step 1
                 ' 0ならbest lap更新中
 
-                If pBestLap = 0 Then
+                If pBestSect = 0 Then
                     If IsDBNull(.Rows(i)(pSectName)) = False Then
                         Me.DataGridView2.Item(pSectName, i).Style = fontStrikeout
                     End If
 
                 Else
                     If IsDBNull(.Rows(i)(pSectName)) = False Then
-                        If .Rows(i)(pSectName) < pBestLap Then
+                        If .Rows(i)(pSectName) < pBestSect Then
                             Me.DataGridView2.Item(pSectName, i).Style = fontStrikeout
 
                         End If
@@ -704,7 +704,7 @@ Public Class Form1
                     End If
 
                     If IsDBNull(.Rows(i)(pSectName)) = False Then
-                        If .Rows(i)(pSectName) = pBestLap Then
+                        If .Rows(i)(pSectName) = pBestSect Then
 
                             DataGridView2.Rows(i).Cells(pSectName).Style.BackColor = Color.Yellow
 
