@@ -267,11 +267,11 @@ Public Class Form1
             ' 改行コードに\rが使われている場合がある
             Dim tmpDataStr = pDataStr.Replace(vbCrLf, vbLf)
 
-            Dim splitList() As String = tmpDataStr.Split(Chr(10)) ' Chr(10) = NL
+            Dim splitList() As String = tmpDataStr.Split(vbLf)
 
             For i As Integer = 1 To splitList.Count - 1 ' 先頭の名前だけのレコードは読み飛ばす  末尾に空白行がある
 
-                Dim splitList2() As String = splitList(i).Split(Chr(44)) ' カンマ区切り
+                Dim splitList2() As String = splitList(i).Split(","c) ' カンマ区切り
                 If splitList2(0) <> "" Then
 
                     If splitList2(0) = "000.00" Then
