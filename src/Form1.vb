@@ -203,7 +203,7 @@ Public Class Form1
                 If DialogBestEdit.TextBoxBestLap.Text <> "" Then
                     .bestLapTime = DialogBestEdit.TextBoxBestLap.Text * 100
                 Else
-                    .bestSec1Time = 0
+                    .bestLapTime = 0
                 End If
                 ' A blank sector box stores 0, which UpdateBest shows as blank and MarkSectTime
                 ' treats as no best.
